@@ -64,11 +64,11 @@ Public Class Form1
 
         If returnval2.Length > 6 Then
             ' Models are told apart by the first 7 characters of the "n" reply, with a tab turned
-            ' into a space. This is why "PM215E " keeps its trailing space wherever devtype is
-            ' compared.
+            ' into a space. This is why "PM215E " and "PPM212 " keep their trailing space
+            ' wherever devtype is compared.
             devtype = returnval2.Substring(0, 7)
             devtype = devtype.Replace(vbTab, " ")
-            If devtype = "OFT820N" Or devtype = "PPM212" Or devtype = "PM215E " Then
+            If devtype = "OFT820N" Or devtype = "PPM212 " Or devtype = "PM215E " Then
                 returnval2 = returnval2.Replace(vbTab, "   ")
                 LabelDevice.Text = returnval2
                 ' The list is locked while connected so the open port is not reopened. Refresh
@@ -226,7 +226,7 @@ Public Class Form1
             If relmode Then
 
                 ' The mode command differs by model: "3" for PPM212 and PM215E, "2" for OFT820N.
-                If devtype = "PPM212" Then SerialPort1.Write("3")
+                If devtype = "PPM212 " Then SerialPort1.Write("3")
                 If devtype = "PM215E " Then
                     SerialPort1.Write("3")
                 End If
@@ -238,7 +238,7 @@ Public Class Form1
                 snrq = True
             Else
                 snrq = False
-                If devtype = "PPM212" Then SerialPort1.Write("3")
+                If devtype = "PPM212 " Then SerialPort1.Write("3")
                 If devtype = "PM215E " Then
                     SerialPort1.Write("3")
                 End If
@@ -247,7 +247,7 @@ Public Class Form1
                 SerialPort1.Write("r")
                 ' The wait before reading the "r" reply differs by model: 100 ms, 1800 ms for
                 ' PM215E, and 200 ms for OFT820N.
-                If devtype = "PPM212" Then
+                If devtype = "PPM212 " Then
                     Thread.Sleep(100)
                 ElseIf devtype = "PM215E " Then
                     Thread.Sleep(1800)
@@ -352,6 +352,8 @@ Public Class Form1
                 Button5.Enabled = True
 
             End If
+            ' Polling stays stopped only while the panel is open.
+            If Not GroupBox1.Visible Then Timer1.Enabled = True
 
         Catch ex As Exception
             MessageBox.Show(ex.Message)
