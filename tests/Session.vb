@@ -1,9 +1,7 @@
-Imports System.Reflection
-
 ''' <summary>
 ''' One run of the program against the stand-in meter: starts stubs/meter.sh on its own
 ''' pseudo-terminal, creates Form1 as the program does, pumps its message loop and answers the
-''' modal boxes that it opens.
+''' modal boxes that it opens through Mono's own message box and file dialog fields.
 ''' </summary>
 Public Class Session
     Implements IDisposable
