@@ -20,7 +20,7 @@ Public Class Form1
     ''' <summary>
     ''' The last reading from the Timer1 poll, which ButtonAdd and Timer2 log.
     ''' </summary>
-    Dim returnval As String
+    Dim returnval As String = ""
     Dim returnlam As String
     ''' <summary>
     ''' The firmware file as uppercase hex digits, two per byte; ButtonUpg_Click consumes it.
@@ -352,8 +352,7 @@ Public Class Form1
                 Button5.Enabled = True
 
             End If
-            ' Polling stays stopped only while the panel is open.
-            If Not GroupBox1.Visible Then Timer1.Enabled = True
+            Timer1.Enabled = True
 
         Catch ex As Exception
             MessageBox.Show(ex.Message)
@@ -606,6 +605,7 @@ Public Class Form1
             ListLam()
             SerialPort1.DiscardInBuffer()
         End If
+        Timer1.Enabled = True
 
     End Sub
 
@@ -810,15 +810,21 @@ Public Class Form1
         Thread.Sleep(100)
         SerialPort1.Write("u")
         Dim returnval6 As String
+        ' The reply is gathered so an "end" split across two reads still ends the loop; 20 empty
+        ' reads in a row (2 s of silence) end it too.
+        Dim uploaded As String = ""
+        Dim ll As Integer = 0
         Do
             System.Threading.Thread.Sleep(100)
             returnval6 = SerialPort1.ReadExisting()
+            uploaded &= returnval6
+            If returnval6 = "" Then ll += 1 Else ll = 0
             ' LF is dropped and each CR becomes CRLF, so the device's lines break in the multiline
             ' TextBox.
             returnval6 = returnval6.Replace(vbLf, "")
             returnval6 = returnval6.Replace(vbCr, vbCrLf)
             TextBox1.AppendText(returnval6)
-        Loop Until returnval6.Contains("end")
+        Loop Until uploaded.Contains("end") Or ll = 20
         TextBox1.Text = TextBox1.Text.Replace("end", "")
         Timer1.Enabled = True
         Button5.Enabled = True

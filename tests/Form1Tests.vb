@@ -147,7 +147,7 @@ Public Class Form1Tests
             Assert.False(s.Form.CheckBox5.Checked)
             Assert.True(s.Form.CheckBox9.Checked)
             Assert.False(s.Form.CheckBox3.Visible)
-            Assert.False(s.Form.Timer1.Enabled)
+            Assert.True(s.Form.Timer1.Enabled)
             s.Form.Button4.PerformClick()
             Assert.False(s.Form.GroupBox1.Visible)
             Assert.True(s.Form.Timer1.Enabled)
@@ -188,9 +188,11 @@ Public Class Form1Tests
     Sub OneRecordAppendsLastReading()
         Using s As New Session("PM215E")
             s.Connect()
+            s.Form.ButtonAdd.PerformClick()
             Session.Pump(800)
             s.Form.ButtonAdd.PerformClick()
-            Assert.Equal(vbNewLine & vbTab & "1310 nm" & vbTab & "-12.30" & vbTab & "dBm" & vbTab, s.Form.TextBox1.Text)
+            Assert.Equal(vbNewLine & vbTab & "1310 nm" & vbTab & vbTab & "dBm" & vbTab &
+                         vbNewLine & vbTab & "1310 nm" & vbTab & "-12.30" & vbTab & "dBm" & vbTab, s.Form.TextBox1.Text)
         End Using
     End Sub
 
@@ -298,6 +300,13 @@ Public Class Form1Tests
             s.Form.Button5.PerformClick()
             Assert.Equal("12:00:01 1310 -12.31" & vbCrLf & "12:00:02 1550 -14.02" & vbCrLf, s.Form.TextBox1.Text)
             Assert.True(s.Form.Timer1.Enabled)
+            s.Form.TextBox1.Text = ""
+            s.Signal("STOP")
+            Dim wake As Threading.Tasks.Task = Threading.Tasks.Task.Delay(4000).ContinueWith(Sub(t) s.Signal("CONT"))
+            s.Form.Button5.PerformClick()
+            Assert.Equal("", s.Form.TextBox1.Text)
+            Assert.True(s.Form.Timer1.Enabled)
+            wake.Wait()
         End Using
     End Sub
 End Class
