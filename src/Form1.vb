@@ -815,7 +815,7 @@ Public Class Form1
         Dim uploaded As String = ""
         Dim ll As Integer = 0
         Do
-            System.Threading.Thread.Sleep(100)
+            Thread.Sleep(100)
             returnval6 = SerialPort1.ReadExisting()
             uploaded &= returnval6
             If returnval6 = "" Then ll += 1 Else ll = 0
