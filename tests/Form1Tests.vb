@@ -1,7 +1,7 @@
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
-''' One test a job of ../shared/JOBS.md, then the rules they rest on, each through Form1 and the
+''' One test for each use of the window, then the rules they rest on, each through Form1 and the
 ''' stand-in meter (power -12.30 dBm; wavelengths 1310, 1550, 1490 and 1270 active).
 ''' </summary>
 Public Class Form1Tests
